@@ -71,6 +71,9 @@ Public Class DifferentialEvolution
         Dim rateCand(iter.nPop - 1) As Double, sucessRate(10) As Double
         Dim sucessInd(2) As Integer ''Sucess
         Dim porcQuant() As Double = {0.05, 0.1}
+        ' With Gen under 10 no generation falls in the first 10%, where rates are drawn, so a
+        ' rate must be set before the first trial.
+        Srate = porcQuant(0)
         Dim listI(-1), listJ(-1), listK(-1) As Integer
         ReDim sln.x(probl.nvar - 1)
         Array.Copy(probl.xo, vars, vars.Length)
