@@ -67,8 +67,10 @@ Public Class HostWindow
                 column.Controls.Add(ShowItem(item))
             End If
         Next
-        Dim box As New GroupBox With {.Text = group.Label, .AutoSize = True, .AutoSizeMode = AutoSizeMode.GrowAndShrink, .MinimumSize = New Size(0, 118)}
+        Dim box As New GroupBox With {.Text = group.Label, .Height = 118}
         box.Controls.Add(items)
+        ' Once laid out, the box fits the controls it shows.
+        AddHandler Shown, Sub() box.Width = items.Left + items.Controls.Cast(Of Control).Where(Function(c) c.Visible).Max(Function(c) c.Right) + 8
         Return box
     End Function
 

@@ -34,6 +34,15 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Public Sub ArrToRangeWritesTheVariableCellsRowByRowAndTheirFormulasRecalculate()
+        Dim sh = Book({"D1", "=A1+10*B1+100*A2+1000*B2+10000*C1"}).ActiveSheet
+        DataStructures.arrToRange(New Double() {1, 2, 3, 4, 5}, {sh.Range("A1:B2"), sh.Range("C1")})
+        Assert.Equal(54321.0, sh.Range("D1").Value)
+        DataStructures.arrToRange(New Double() {0, 0, 0, 0, 1}, {sh.Range("A1:B2"), sh.Range("C1")})
+        Assert.Equal(10000.0, sh.Range("D1").Value)
+    End Sub
+
+    <Fact>
     Public Sub RangeToArrGivesEqualityErrorsAndInequalitiesAndPenalisesErrorValues()
         Dim sh = Book({"A1", -0.00005, "A2", 0.5, "B1", 2.0, "B2", "=1/0", "C1", 9.0}).ActiveSheet
         Dim arr = DataStructures.rangeToArr({sh.Range("A1:A2"), sh.Range("B1:B2"), sh.Range("C1")}, {1, 2, 3}, 0.0001)
