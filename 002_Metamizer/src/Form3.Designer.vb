@@ -134,7 +134,6 @@ Partial Class Form3
         Me.Name = "Form3"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Variable"
-        Me.TopMost = True
         Me.ResumeLayout(False)
         Me.PerformLayout()
 

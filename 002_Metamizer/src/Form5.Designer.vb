@@ -115,7 +115,6 @@ Partial Class Form5
         Me.Name = "Form5"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Constraint"
-        Me.TopMost = True
         Me.ResumeLayout(False)
         Me.PerformLayout()
 

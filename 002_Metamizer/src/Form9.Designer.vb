@@ -101,7 +101,6 @@ Partial Class Form9
         Me.Name = "Form9"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "License"
-        Me.TopMost = True
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
