@@ -57,12 +57,6 @@ Namespace Interop.Excel
             Me.sheet = sheet
         End Sub
 
-        Public ReadOnly Property Name As String
-            Get
-                Return sheet.Name
-            End Get
-        End Property
-
         ''' <summary>The cells at an address such as "=Sheet1!$A$1:$B$2", "Sheet1!A1", "$A$1" or
         ''' "A1:B3"; a sheet-qualified address resolves on that sheet. Any other text throws, as
         ''' Excel does.</summary>

@@ -29,12 +29,6 @@ Namespace Tools.Ribbon
 
     Public Class RibbonControlEventArgs
         Inherits EventArgs
-
-        Public ReadOnly Property Control As RibbonControl
-
-        Public Sub New(control As RibbonControl)
-            Me.Control = control
-        End Sub
     End Class
 
     ''' <summary>What every ribbon part has. Layout is the host's, so the layout calls do nothing.</summary>
@@ -74,7 +68,7 @@ Namespace Tools.Ribbon
 
         ''' <summary>The user clicks the button.</summary>
         Public Sub PerformClick()
-            RaiseEvent Click(Me, New RibbonControlEventArgs(Me))
+            RaiseEvent Click(Me, New RibbonControlEventArgs)
         End Sub
     End Class
 
@@ -86,7 +80,7 @@ Namespace Tools.Ribbon
         ''' <summary>The user clicks the box: Checked flips, then Click is raised.</summary>
         Public Sub PerformClick()
             Checked = Not Checked
-            RaiseEvent Click(Me, New RibbonControlEventArgs(Me))
+            RaiseEvent Click(Me, New RibbonControlEventArgs)
         End Sub
     End Class
 
@@ -98,7 +92,7 @@ Namespace Tools.Ribbon
         ''' <summary>The user types text into the box and commits it.</summary>
         Public Sub PerformEdit(text As String)
             Me.Text = text
-            RaiseEvent TextChanged(Me, New RibbonControlEventArgs(Me))
+            RaiseEvent TextChanged(Me, New RibbonControlEventArgs)
         End Sub
     End Class
 

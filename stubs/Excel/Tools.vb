@@ -17,11 +17,9 @@ Namespace Tools
     End Class
 
     Public Class CustomTaskPane
-        Public ReadOnly Property Control As UserControl
         Private ReadOnly window As New Form With {.Width = 360, .Height = 520}
 
         Friend Sub New(control As UserControl, title As String)
-            Me.Control = control
             window.Text = title
             control.Dock = DockStyle.Fill
             window.Controls.Add(control)

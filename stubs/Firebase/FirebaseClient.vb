@@ -34,11 +34,8 @@ Namespace Database
     Public Class FirebaseException
         Inherits Exception
 
-        Public ReadOnly Property RequestUrl As String
-
         Public Sub New(requestUrl As String)
             MyBase.New("The licence server refused the request " & requestUrl)
-            Me.RequestUrl = requestUrl
         End Sub
     End Class
 
