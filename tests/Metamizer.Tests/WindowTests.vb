@@ -63,7 +63,12 @@ Public Class WindowTests
         Assert.Equal({9.0, 9.0}, problem.ub)
         Assert.Equal({0, 1}, problem.intVar)
         ribbon.Button2.PerformClick()
-        Assert.Equal({"A1:A2", "Integer", "0", "9"}, Opened(Of Form2)().ListView1.Items(0).SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text))
+        list = Opened(Of Form2)()
+        Assert.Equal({"A1:A2", "Integer", "0", "9"}, list.ListView1.Items(0).SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text))
+        list.ListView1.Items(0).Selected = True
+        list.Button3.PerformClick()
+        list.Close()
+        Assert.Equal("=0", Named(app, "AIOS_DE_nVar"))
     End Sub
 
     <Fact>
