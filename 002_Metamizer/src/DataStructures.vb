@@ -123,7 +123,9 @@ Public Class DataStructures
                 If vartype = "3" Then
                     ' Only the first flat index of the discrete range is recorded.
                     Base.appendToInt(pr.disVar, pr.nvar)
-                    point = CDbl(Mid$(CStr(names.Item("AIOS_DE_ub_" & i).RefersTo), 2))
+                    ' The start is the place of the cell's value in its table, row by row; a value
+                    ' not in the table starts at the first item.
+                    point = Math.Max(1, CType(pr.disTbl(n).Value, Array).Cast(Of Object).ToList().IndexOf(pr.variables(i).Value) + 1)
                 End If
             End If
             Base.appendToDouble(pr.xo, point)

@@ -81,10 +81,10 @@ Public Class DifferentialEvolution
             If vars(i) < probl.lb(i) Or vars(i) > probl.ub(i) Then
                 vars(i) = probl.lb(i) + (probl.ub(i) - probl.lb(i)) * Rnd()
             End If
-            ' For an integer input, the value here comes from xo itself, rounded, even if the
-            ' bounds check above redrew it.
+            ' An integer input is rounded after the bounds check, so a start outside its bounds
+            ' is redrawn first.
             If Array.IndexOf((probl.intVar), i) <> -1 Then
-                vars(i) = Math.Round(probl.xo(i))
+                vars(i) = Math.Round(vars(i))
                 a = Array.IndexOf(probl.disVar, i)
                 If a <> -1 Then
                     vars(i) = SetDiscrete(vars(i), probl.disTbl(a))
@@ -96,9 +96,11 @@ Public Class DifferentialEvolution
         ' back for display.
         sln.f = If(Not probl.minimization, -probl.fitness.Value, probl.fitness.Value)
         Array.Copy(vars, sln.x, vars.Length)
-        ' Each test restarts the population from scratch. sln carries the best result across
-        ' tests.
+        ' Each test restarts the population and the credits of the crossover rates from
+        ' scratch, as the rate pool starts again from two rates. sln carries the best result
+        ' across tests.
         For T = 1 To iter.nIter
+            ReDim sucessRate(10)
             For i = 0 To iter.nPop - 1
                 ReDim pop(i)(probl.nvar - 1)
                 For j = 0 To probl.nvar - 1
@@ -208,17 +210,17 @@ Public Class DifferentialEvolution
                     Else
                         ' This is the classic scheme: base sucessInd(2) plus one scaled
                         ' difference, with c1 in (-1, 1) and a random sign.
-                        sucessInd(0) = CInt(Math.Floor(CDbl(Rnd() * (iter.nPop - 1))))
+                        sucessInd(0) = CInt(Math.Floor(CDbl(Rnd() * iter.nPop)))
                         Do While sucessInd(0) = i
-                            sucessInd(0) = CInt(Math.Floor(CDbl(Rnd() * (iter.nPop - 1))))
+                            sucessInd(0) = CInt(Math.Floor(CDbl(Rnd() * iter.nPop)))
                         Loop
-                        sucessInd(1) = CInt(Math.Floor(CDbl(Rnd() * (iter.nPop - 1))))
+                        sucessInd(1) = CInt(Math.Floor(CDbl(Rnd() * iter.nPop)))
                         Do While sucessInd(1) = sucessInd(0) Or sucessInd(1) = i
-                            sucessInd(1) = CInt(Math.Floor(CDbl(Rnd() * (iter.nPop - 1))))
+                            sucessInd(1) = CInt(Math.Floor(CDbl(Rnd() * iter.nPop)))
                         Loop
-                        sucessInd(2) = CInt(Math.Floor(CDbl(Rnd() * (iter.nPop - 1))))
+                        sucessInd(2) = CInt(Math.Floor(CDbl(Rnd() * iter.nPop)))
                         Do While sucessInd(2) = sucessInd(1) Or sucessInd(2) = sucessInd(1) Or sucessInd(2) = i
-                            sucessInd(2) = CInt(Math.Floor(CDbl(Rnd() * (iter.nPop - 1))))
+                            sucessInd(2) = CInt(Math.Floor(CDbl(Rnd() * iter.nPop)))
                         Loop
                         c1 = If(Rnd() <= 0.5, Rnd(), CSng(-1 * Rnd()))
                         randIndex = Math.Floor(Rnd() * (probl.nvar))
@@ -572,7 +574,7 @@ Public Class DifferentialEvolution
                 vars(j) = probl.lb(j) + (probl.ub(j) - probl.lb(j)) * Rnd()
             End If
             If Array.IndexOf((probl.intVar), j) <> -1 Then
-                vars(j) = Math.Round(probl.xo(j))
+                vars(j) = Math.Round(vars(j))
                 a = Array.IndexOf(probl.disVar, j)
                 If a <> -1 Then
                     vars(j) = SetDiscrete(vars(j), probl.disTbl(a))

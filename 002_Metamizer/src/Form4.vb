@@ -20,6 +20,7 @@ Public Class Form4
 
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
+        If ListView1.SelectedItems.Count = 0 Then Exit Sub
         Dim f5 As New Form5 With {
             .Owner = Me
         }

@@ -88,9 +88,9 @@ Public Class Metaheuristic
         If countf = 3 Then
             Dim iA() = sortAscending(cv)
             RI = iA
-            Sc(0) = cv(0) / cv(0)
-            Sc(1) = cv(0) / cv(1)
-            Sc(2) = cv(0) / cv(2)
+            Sc(0) = cv(RI(0)) / cv(RI(0))
+            Sc(1) = cv(RI(0)) / cv(RI(1))
+            Sc(2) = cv(RI(0)) / cv(RI(2))
         ElseIf countf = 2 Then
             Dim iA() = sortAscending({cv(auxCC(0)), cv(auxCC(1))})
             ReDim RI(2)

@@ -12,7 +12,7 @@ Public Class RuleTests
 
     <Fact>
     Public Sub GetProblemReadsConstantAndRangeBoundsAndIntegerAndDiscreteVariables()
-        Dim app = Book({"A1", 1.5, "A2", 2.5, "B1", 2.6, "C1", 7.0, "D1", 3.0, "D2", 4.0, "E1", 10.0, "F1", 20.0, "E2", 30.0, "F2", 40.0},
+        Dim app = Book({"A1", 1.5, "A2", 2.5, "B1", 2.6, "C1", 20.0, "D1", 3.0, "D2", 4.0, "E1", 10.0, "F1", 20.0, "E2", 30.0, "F2", 40.0},
                        "AIOS_DE_objMin", "=FALSE", "AIOS_DE_funObj", "=Sheet1!$G$1", "AIOS_DE_nVar", "=3",
                        "AIOS_DE_var_0", "=A1:A2", "AIOS_DE_vtype_0", "=1", "AIOS_DE_lb_0", "=-1", "AIOS_DE_ub_0", "=D1:D2",
                        "AIOS_DE_var_1", "=B1", "AIOS_DE_vtype_1", "=2", "AIOS_DE_lb_1", "=0", "AIOS_DE_ub_1", "=5",
@@ -24,8 +24,8 @@ Public Class RuleTests
         Assert.Equal({-1.0, -1.0, 0.0, 1.0}, pr.lb)
         ' A discrete variable's upper bound is the number of items in its table.
         Assert.Equal({3.0, 4.0, 5.0, 4.0}, pr.ub)
-        ' An integer value is rounded; a discrete one starts at its upper-bound constant.
-        Assert.Equal({1.5, 2.5, 3.0, 3.0}, pr.xo)
+        ' An integer value is rounded; a discrete one starts at its value's place in its table.
+        Assert.Equal({1.5, 2.5, 3.0, 2.0}, pr.xo)
         Assert.Equal({2, 3}, pr.intVar)
         Assert.Equal({3}, pr.disVar)
         Assert.Equal(2, pr.nCons)
@@ -74,6 +74,8 @@ Public Class RuleTests
             Dim weights = Metaheuristic.Tournament(example.Item1, f, r)
             Assert.Equal(example.Item2, r)
             Assert.Equal(1.0, weights.Sum(), 10)
+            ' The weights fall with the rank that r is put in.
+            Assert.True(weights(0) >= weights(1) And weights(1) >= weights(2), String.Join(" ", weights))
         Next
     End Sub
 

@@ -23,6 +23,14 @@ Public Class SolveTests
         Assert.StartsWith("Test = 1,  Generation = 100, Objetive = ", app.StatusBar)
         Assert.False(Ribbon.run)
         Assert.True(app.ScreenUpdating)
+        ' Three tests (the Test box) over A1:A4, A3 and A4 free: each test starts its crossover
+        ' rates afresh. The draws are fixed to a sequence in which a rate earned late in a test
+        ' leads when the next one begins.
+        app = Paraboloid("AIOS_DE_var_0", "=Sheet1!$A$1:$A$4")
+        Ribbon.EditBox1.PerformEdit("3")
+        Rnd(-1) : Randomize(7)
+        Ribbon.Button5.PerformClick()
+        Assert.StartsWith("Test = 3,  Generation = 100, Objetive = ", app.StatusBar)
     End Sub
 
     <Fact>
@@ -51,10 +59,10 @@ Public Class SolveTests
     <Fact>
     Public Sub RunSolvesAConstrainedIntegerAndDiscreteProblemWithEMDE()
         ' x integer in [0, 5], z one of E1:E3; min (x - 2.6)^2 + (z - 2.4)^2 with x + z <= 5
-        Dim app = Book({"A1", 0.0, "A2", 1.5, "E1", 1.5, "E2", 2.5, "E3", 4.0, "B1", "=(A1-2.6)^2+(A2-2.4)^2", "C1", "=A1+A2-5"},
+        Dim app = Book({"A1", 0.0, "A2", 1.5, "E1", 1.5, "E2", 2.5, "E3", 4.0, "F1", 3.0, "B1", "=(A1-2.6)^2+(A2-2.4)^2", "C1", "=A1+A2-5"},
                        "AIOS_DE_funObj", "=B1", "AIOS_DE_objMin", "=TRUE", "AIOS_DE_nVar", "=2",
                        "AIOS_DE_var_0", "=A1", "AIOS_DE_vtype_0", "=2", "AIOS_DE_lb_0", "=0", "AIOS_DE_ub_0", "=5",
-                       "AIOS_DE_var_1", "=A2", "AIOS_DE_vtype_1", "=3", "AIOS_DE_lb_1", "=E1:E3", "AIOS_DE_ub_1", "=3",
+                       "AIOS_DE_var_1", "=A2", "AIOS_DE_vtype_1", "=3", "AIOS_DE_lb_1", "=E1:E3", "AIOS_DE_ub_1", "=F1",
                        "AIOS_DE_nCons", "=1", "AIOS_DE_cCell_0", "=C1", "AIOS_DE_ctype_0", "=2", "AIOS_DE_cval_0", "=0")
         Ribbon.Button5.PerformClick()
         Assert.Equal(2.0, Cell(app, "A1"))
@@ -62,14 +70,27 @@ Public Class SolveTests
     End Sub
 
     <Fact>
+    Public Sub AnIntegerStartOutsideItsBoundsIsNotTheResult()
+        ' min (x - 9)^2 over the integer x in [0, 5], started at 9: with DE, then with EMDE
+        For Each constraint In {New String() {}, New String() {"AIOS_DE_nCons", "=1", "AIOS_DE_cCell_0", "=C1", "AIOS_DE_ctype_0", "=2"}}
+            Dim app = Book({"A1", 9.0, "B1", "=(A1-9)^2", "C1", "=A1-10"},
+                           {"AIOS_DE_funObj", "=B1", "AIOS_DE_objMin", "=TRUE", "AIOS_DE_nVar", "=1",
+                            "AIOS_DE_var_0", "=A1", "AIOS_DE_vtype_0", "=2", "AIOS_DE_lb_0", "=0", "AIOS_DE_ub_0", "=5"}.Concat(constraint).ToArray())
+            Ribbon.Button5.PerformClick()
+            Assert.Equal(5.0, Cell(app, "A1"))
+        Next
+    End Sub
+
+    <Fact>
     Public Sub GenAndPopBoxesAndCheckBoxesWriteTheirNames()
         Dim app = Paraboloid()
         Ribbon.EditBox2.PerformEdit("5")
-        Ribbon.EditBox3.PerformEdit("8")
+        Ribbon.EditBox3.PerformEdit("3")
         Ribbon.CheckBox1.PerformClick()
-        Assert.Equal({"=5", "=8", "=True"}, {Named(app, "AIOS_DE_Tmax"), Named(app, "AIOS_DE_nPop"), Named(app, "AIOS_DE_X0")})
+        Assert.Equal({"=5", "=3", "=True"}, {Named(app, "AIOS_DE_Tmax"), Named(app, "AIOS_DE_nPop"), Named(app, "AIOS_DE_X0")})
         Assert.True(Ribbon.Xo)
-        ' Gen under 10 leaves no generation to draw a crossover rate in.
+        ' Gen under 10 leaves no generation to draw a crossover rate in; three members are the
+        ' fewest that the classic scheme can draw its donors from.
         Ribbon.Button5.PerformClick()
         Assert.StartsWith("Test = 1,  Generation = 5,", app.StatusBar)
         Ribbon.CheckBox2.PerformClick()

@@ -89,6 +89,8 @@ Public Class WindowTests
         app.ActiveSheet.Range("C1").Value = "=A1-A2"
         ribbon.Button3.PerformClick()
         Dim list = Opened(Of Form4)()
+        ' Edit with no row selected does nothing.
+        list.Button2.PerformClick()
         list.Button1.PerformClick()
         Dim editor = Opened(Of Form5)()
         editor.TextBox1.Text = "C1"
