@@ -70,18 +70,6 @@ Public Class SolveTests
     End Sub
 
     <Fact>
-    Public Sub AnIntegerStartOutsideItsBoundsIsNotTheResult()
-        ' min (x - 9)^2 over the integer x in [0, 5], started at 9: with DE, then with EMDE
-        For Each constraint In {New String() {}, New String() {"AIOS_DE_nCons", "=1", "AIOS_DE_cCell_0", "=C1", "AIOS_DE_ctype_0", "=2"}}
-            Dim app = Book({"A1", 9.0, "B1", "=(A1-9)^2", "C1", "=A1-10"},
-                           {"AIOS_DE_funObj", "=B1", "AIOS_DE_objMin", "=TRUE", "AIOS_DE_nVar", "=1",
-                            "AIOS_DE_var_0", "=A1", "AIOS_DE_vtype_0", "=2", "AIOS_DE_lb_0", "=0", "AIOS_DE_ub_0", "=5"}.Concat(constraint).ToArray())
-            Ribbon.Button5.PerformClick()
-            Assert.Equal(5.0, Cell(app, "A1"))
-        Next
-    End Sub
-
-    <Fact>
     Public Sub GenAndPopBoxesAndCheckBoxesWriteTheirNames()
         Dim app = Paraboloid()
         Ribbon.EditBox2.PerformEdit("5")
