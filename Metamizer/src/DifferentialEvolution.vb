@@ -83,7 +83,7 @@ Public Class DifferentialEvolution
             End If
             ' An integer input is rounded after the bounds check, so a start outside its bounds
             ' is redrawn first.
-            If Array.IndexOf((probl.intVar), i) <> -1 Then
+            If Array.IndexOf(probl.intVar, i) <> -1 Then
                 vars(i) = Math.Round(vars(i))
                 a = Array.IndexOf(probl.disVar, i)
                 If a <> -1 Then
@@ -111,7 +111,7 @@ Public Class DifferentialEvolution
                     ' Integer inputs are rounded before being stored in the population. The
                     ' discrete snap is applied only to the copy written to the sheet, so pop holds
                     ' rounded values that are not snapped.
-                    If Array.IndexOf((probl.intVar), j) <> -1 Then
+                    If Array.IndexOf(probl.intVar, j) <> -1 Then
                         vars(j) = Math.Round(vars(j))
                         pop(i)(j) = vars(j)
                         a = Array.IndexOf(probl.disVar, j)
@@ -133,28 +133,28 @@ Public Class DifferentialEvolution
                     ' during the first 10% of Tmax. With Tmax = 600 the pool has 2 rates up to gen
                     ' 10, then 4 up to 15, 6 up to 20, 8 up to 25, 10 up to 30 and 11 up to 60.
                     If Not improve(i) And gen <= 0.1 * iter.Tmax Then
-                        If gen <= 0.016666666666666666 * iter.Tmax Then
+                        If gen <= iter.Tmax / 60 Then
                             porcQuant = {0.05, 0.1}
-                        ElseIf gen <= 0.025 * iter.Tmax And gen > 0.016666666666666666 * iter.Tmax Then
+                        ElseIf gen <= 0.025 * iter.Tmax And gen > iter.Tmax / 60 Then
                             porcQuant = {0.05, 0.1, 0.2, 0.3}
-                        ElseIf gen <= 0.03333333333333333 * iter.Tmax And gen > 0.025 * iter.Tmax Then
+                        ElseIf gen <= iter.Tmax / 30 And gen > 0.025 * iter.Tmax Then
                             porcQuant = {0.05, 0.1, 0.2, 0.3, 0.4, 0.5}
-                        ElseIf gen <= 0.041666666666666664 * iter.Tmax And gen > 0.03333333333333333 * iter.Tmax Then
+                        ElseIf gen <= iter.Tmax / 24 And gen > iter.Tmax / 30 Then
                             porcQuant = {0.05, 0.1, 0.2, 0.3, 0.4, 0.5, 0.6, 0.7}
-                        ElseIf gen <= 0.05 * iter.Tmax And gen > 0.041666666666666664 * iter.Tmax Then
+                        ElseIf gen <= 0.05 * iter.Tmax And gen > iter.Tmax / 24 Then
                             porcQuant = {0.05, 0.1, 0.2, 0.3, 0.4, 0.5, 0.6, 0.7, 0.8, 0.9}
                         ElseIf gen <= 0.1 * iter.Tmax And gen > 0.05 * iter.Tmax Then
                             porcQuant = {0.05, 0.1, 0.2, 0.3, 0.4, 0.5, 0.6, 0.7, 0.8, 0.9, 0.95}
                         End If
                         ' Rnd() is below 1, so this gives an index from 0 to Length - 1.
-                        randNumQuant = CInt(Math.Floor(CDbl(Rnd() * porcQuant.Length)))
+                        randNumQuant = CInt(Math.Floor(Rnd() * porcQuant.Length))
                         Srate = porcQuant(randNumQuant)
                     ElseIf Not improve(i) And gen > 0.1 * iter.Tmax Then
                         perc(i) = perc(i) + 1
                         If perc(i) = 21 Then
                             perc(i) = 0
                             porcQuant = {0.05, 0.1, 0.2, 0.3, 0.4, 0.5, 0.6, 0.7, 0.8, 0.9, 0.95}
-                            randNumQuant = CInt(Math.Floor(CDbl(Rnd() * porcQuant.Length)))
+                            randNumQuant = CInt(Math.Floor(Rnd() * porcQuant.Length))
                             Srate = porcQuant(randNumQuant)
                         End If
                     Else
@@ -173,9 +173,9 @@ Public Class DifferentialEvolution
                     ' Either scheme is chosen with equal chance. This one uses three individuals
                     ' taken from the lists filled above, with two independent weights in [0, 1).
                     If Rnd() <= 0.5 Then
-                        randNumQuant = CInt(Math.Floor(CDbl(Rnd() * listI.Length)))
-                        randNum = CInt(Math.Floor(CDbl(Rnd() * listJ.Length)))
-                        randNum2 = CInt(Math.Floor(CDbl(Rnd() * listK.Length)))
+                        randNumQuant = CInt(Math.Floor(Rnd() * listI.Length))
+                        randNum = CInt(Math.Floor(Rnd() * listJ.Length))
+                        randNum2 = CInt(Math.Floor(Rnd() * listK.Length))
                         sucessInd(0) = listI(randNumQuant)
                         sucessInd(1) = listJ(randNum)
                         sucessInd(2) = listK(randNum2)
@@ -183,7 +183,7 @@ Public Class DifferentialEvolution
                         c2 = Rnd()
                         ' The coordinate at randIndex always takes the mutant value, so the trial
                         ' differs from pop(i) in at least one input.
-                        randIndex = Math.Floor(Rnd() * (probl.nvar))
+                        randIndex = Math.Floor(Rnd() * probl.nvar)
                         For j = 0 To probl.nvar - 1
                             If Rnd() < Srate Or randIndex = j Then
                                 vars(j) = pop(sucessInd(2))(j) + c1 * (pop(sucessInd(0))(j) - pop(sucessInd(2))(j)) + c2 * (pop(sucessInd(2))(j) - pop(sucessInd(1))(j))
@@ -198,7 +198,7 @@ Public Class DifferentialEvolution
                                 vars(j) = probl.lb(j) + (probl.ub(j) - probl.lb(j)) * Rnd()
                             End If
                             vc(j) = vars(j)
-                            If Array.IndexOf((probl.intVar), j) <> -1 Then
+                            If Array.IndexOf(probl.intVar, j) <> -1 Then
                                 vars(j) = Math.Round(vars(j))
                                 vc(j) = vars(j)
                                 a = Array.IndexOf(probl.disVar, j)
@@ -210,20 +210,20 @@ Public Class DifferentialEvolution
                     Else
                         ' This is the classic scheme: base sucessInd(2) plus one scaled
                         ' difference, with c1 in (-1, 1) and a random sign.
-                        sucessInd(0) = CInt(Math.Floor(CDbl(Rnd() * iter.nPop)))
+                        sucessInd(0) = CInt(Math.Floor(Rnd() * iter.nPop))
                         Do While sucessInd(0) = i
-                            sucessInd(0) = CInt(Math.Floor(CDbl(Rnd() * iter.nPop)))
+                            sucessInd(0) = CInt(Math.Floor(Rnd() * iter.nPop))
                         Loop
-                        sucessInd(1) = CInt(Math.Floor(CDbl(Rnd() * iter.nPop)))
+                        sucessInd(1) = CInt(Math.Floor(Rnd() * iter.nPop))
                         Do While sucessInd(1) = sucessInd(0) Or sucessInd(1) = i
-                            sucessInd(1) = CInt(Math.Floor(CDbl(Rnd() * iter.nPop)))
+                            sucessInd(1) = CInt(Math.Floor(Rnd() * iter.nPop))
                         Loop
-                        sucessInd(2) = CInt(Math.Floor(CDbl(Rnd() * iter.nPop)))
+                        sucessInd(2) = CInt(Math.Floor(Rnd() * iter.nPop))
                         Do While sucessInd(2) = sucessInd(1) Or sucessInd(2) = sucessInd(1) Or sucessInd(2) = i
-                            sucessInd(2) = CInt(Math.Floor(CDbl(Rnd() * iter.nPop)))
+                            sucessInd(2) = CInt(Math.Floor(Rnd() * iter.nPop))
                         Loop
-                        c1 = If(Rnd() <= 0.5, Rnd(), CSng(-1 * Rnd()))
-                        randIndex = Math.Floor(Rnd() * (probl.nvar))
+                        c1 = If(Rnd() <= 0.5, Rnd(), -Rnd())
+                        randIndex = Math.Floor(Rnd() * probl.nvar)
                         For j = 0 To probl.nvar - 1
                             If Rnd() < Srate Or randIndex = j Then
                                 vars(j) = pop(sucessInd(2))(j) + c1 * (pop(sucessInd(0))(j) - pop(sucessInd(1))(j))
@@ -236,7 +236,7 @@ Public Class DifferentialEvolution
                             End If
 
                             vc(j) = vars(j)
-                            If Array.IndexOf((probl.intVar), j) <> -1 Then
+                            If Array.IndexOf(probl.intVar, j) <> -1 Then
                                 vars(j) = Math.Round(vars(j))
                                 vc(j) = vars(j)
                                 a = Array.IndexOf(probl.disVar, j)
@@ -364,7 +364,7 @@ Public Class DifferentialEvolution
         Dim vars(probl.nvar - 1), pval(probl.nvar - 1) As Double
         Dim pfit(iter.nPop - 1) As Double
         Dim pop(iter.nPop - 1)(), pconstr(iter.nPop - 1)(), constr() As Double
-        Dim Tx_stall(iter.nPop - 1) As Integer, sln As solution, preCons(), r3() As Double, r0() As Double, listI(iter.nPop - 2) As Integer
+        Dim sln As solution, preCons(), r3() As Double, r0() As Double, listI(iter.nPop - 2) As Integer
 
         Dim mu(2) As Integer, Fm(2) As Double
         Dim jrand As Integer
@@ -559,7 +559,7 @@ Public Class DifferentialEvolution
         Dim vars(probl.nvar - 1), pval(probl.nvar - 1) As Double
         Dim pfit(iter.nPop - 1) As Double
         Dim pop(iter.nPop - 1)(), pconstr(iter.nPop - 1)(), constr() As Double
-        Dim Tx_stall(iter.nPop - 1) As Integer, sln As solution, r3() As Double, r0() As Double, listI(iter.nPop - 2) As Integer
+        Dim sln As solution, r3() As Double, r0() As Double, listI(iter.nPop - 2) As Integer
 
         Dim mu(2) As Integer
         Dim jrand As Integer
@@ -573,7 +573,7 @@ Public Class DifferentialEvolution
             If vars(j) < probl.lb(j) Or vars(j) > probl.ub(j) Then
                 vars(j) = probl.lb(j) + (probl.ub(j) - probl.lb(j)) * Rnd()
             End If
-            If Array.IndexOf((probl.intVar), j) <> -1 Then
+            If Array.IndexOf(probl.intVar, j) <> -1 Then
                 vars(j) = Math.Round(vars(j))
                 a = Array.IndexOf(probl.disVar, j)
                 If a <> -1 Then
@@ -592,7 +592,7 @@ Public Class DifferentialEvolution
                 For j = 0 To probl.nvar - 1
                     vars(j) = If(Not Globals.Ribbons.Ribbon1.conv, unifrnd(probl.lb(j), probl.ub(j)), probl.xo(j))
                     pop(s)(j) = vars(j)
-                    If Array.IndexOf((probl.intVar), j) <> -1 Then
+                    If Array.IndexOf(probl.intVar, j) <> -1 Then
                         vars(j) = Math.Round(vars(j))
                         pop(s)(j) = vars(j)
                         a = Array.IndexOf(probl.disVar, j)
@@ -644,7 +644,7 @@ Public Class DifferentialEvolution
                         End If
 
                         pval(j) = vars(j)
-                        If Array.IndexOf((probl.intVar), j) <> -1 Then
+                        If Array.IndexOf(probl.intVar, j) <> -1 Then
                             vars(j) = Math.Round(vars(j))
                             pval(j) = vars(j)
                             a = Array.IndexOf(probl.disVar, j)
