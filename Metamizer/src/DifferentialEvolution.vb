@@ -169,7 +169,7 @@ Public Class DifferentialEvolution
                     ' done to the argument.
                     Array.Copy(quant, quantCand, quantCand.Length)
 
-                    CrossoverRateAdaptation(iter.nPop, quantCand, listI, listJ, listK)
+                    SplitPopulation(iter.nPop, quantCand, listI, listJ, listK)
                     ' Either scheme is chosen with equal chance. This one uses three individuals
                     ' taken from the lists filled above, with two independent weights in [0, 1).
                     If Rnd() <= 0.5 Then

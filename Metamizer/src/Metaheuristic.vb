@@ -3,45 +3,42 @@ Imports Excel = Microsoft.Office.Interop.Excel
 
 Public Class Metaheuristic
 
-    Public Shared Sub CrossoverRateAdaptation(nPop As Integer, Fit() As Double, ByRef AA() As Integer,
-                                     ByRef BB() As Integer, ByRef CC() As Integer)
+    Public Shared Sub SplitPopulation(nPop As Integer, Fit() As Double, ByRef best() As Integer,
+                                     ByRef worst() As Integer, ByRef middle() As Integer)
 
         'Fitness based population split
 
         'SCOPE:	To divide into 3 subgroups as 0.1 from below and 0.1 from top; the middle 0.8
 
-        'INPUT	Fit() As Double							    OUTPUT	AA()-10% of pop best
-        'NPOP: Population number					                BB()-10% of pop worst
-        '                                                           CC()-80% of pop middle
+        'INPUT	Fit() As Double							    OUTPUT	best()-10% of pop best
+        'NPOP: Population number					                worst()-10% of pop worst
+        '                                                           middle()-80% of pop middle
 
-        Dim iA As Integer = Math.Ceiling(0.1 * nPop)
-        Dim ri2 As Integer, ri3 As Integer
-        ri2 = 0
-        ri3 = 0
+        Dim groupSize As Integer = Math.Ceiling(0.1 * nPop)
 
         Dim idx() = sortAscending(Fit)
 
-        ' iA = ceil(0.1 * nPop), so nPop = 25 gives 3 best, 19 middle and 3 worst.
-        ReDim AA(iA - 1)
-        ReDim BB(iA - 1)
-        ReDim CC(nPop - 2 * iA - 1)
+        ' groupSize = ceil(0.1 * nPop), so nPop = 25 gives 3 best, 19 middle and 3 worst.
+        ReDim best(groupSize - 1)
+        ReDim worst(groupSize - 1)
+        ReDim middle(nPop - 2 * groupSize - 1)
         Dim i As Integer = 0
         Dim j As Integer = 0
 
-        Do While i >= 0 And i <= iA - 1
-            AA(j) = idx(i)
+        Do While i >= 0 And i <= groupSize - 1
+            best(j) = idx(i)
             j = j + 1
             i = i + 1
         Loop
         j = 0
-        Do While i > iA - 1 And i <= nPop - iA - 1
-            CC(j) = idx(i)
+        Do While i > groupSize - 1 And i <= nPop - groupSize - 1
+            middle(j) = idx(i)
             i = i + 1
             j = j + 1
         Loop
         j = 0
-        Do While i > nPop - iA - 1 And i <= nPop - 1
-            BB(j) = idx(i)
+        Do While i > nPop - groupSize - 1 And i <= nPop - 1
+            worst(j) = idx(i)
             j = j + 1
             i = i + 1
         Loop
@@ -57,46 +54,43 @@ Public Class Metaheuristic
         ''   F: Fitness function (objective values) for each chromosome. 
         '' 	R: List of members in the mating pool    
         '' +++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
-        Dim auxCC() As Integer, auxCC_sort As Integer()
-        Dim ini1 As Double
+        Dim infeasible() As Integer, feasible As Integer()
         Dim Tn(2) As Double
         Dim Sc(2) As Double, Sc_sum As Double
         Dim RI() As Integer
         Dim i, ri2, ri3 As Integer
         Dim Rtr(2) As Integer
-        Dim countf As Integer
-        Dim countInf As Integer
+        Dim nInfeasible As Integer
 
-        countf = 0
+        nInfeasible = 0
         ri2 = 0
         ri3 = 0
         ' Only three candidates are ranked, as Sc, Tn and Rtr have three slots. A cv above zero
         ' counts as infeasible.
         For i = 0 To UBound(cv)
             If cv(i) > 0 Then
-                ReDim Preserve auxCC(ri2)
-                auxCC(ri2) = i
-                countf = countf + 1
+                ReDim Preserve infeasible(ri2)
+                infeasible(ri2) = i
+                nInfeasible = nInfeasible + 1
                 ri2 = ri2 + 1
             Else
-                ReDim Preserve auxCC_sort(ri3)
-                auxCC_sort(ri3) = i
+                ReDim Preserve feasible(ri3)
+                feasible(ri3) = i
                 ri3 = ri3 + 1
             End If
         Next
 
-        If countf = 3 Then
-            Dim iA() = sortAscending(cv)
-            RI = iA
+        If nInfeasible = 3 Then
+            RI = sortAscending(cv)
             Sc(0) = cv(RI(0)) / cv(RI(0))
             Sc(1) = cv(RI(0)) / cv(RI(1))
             Sc(2) = cv(RI(0)) / cv(RI(2))
-        ElseIf countf = 2 Then
-            Dim iA() = sortAscending({cv(auxCC(0)), cv(auxCC(1))})
+        ElseIf nInfeasible = 2 Then
+            Dim iA() = sortAscending({cv(infeasible(0)), cv(infeasible(1))})
             ReDim RI(2)
-            RI(0) = auxCC_sort(0)
-            RI(1) = auxCC(iA(0))
-            RI(2) = auxCC(iA(1))
+            RI(0) = feasible(0)
+            RI(1) = infeasible(iA(0))
+            RI(2) = infeasible(iA(1))
 
             Sc(0) = 1
             ' Weights fall as rank falls: 1, then [0.75, 1), then between 0.5 and Sc(1). Rnd()
@@ -104,19 +98,18 @@ Public Class Metaheuristic
             Sc(1) = 0.75 + 0.25 * Rnd()
             Sc(2) = 0.5 + (Sc(1) - 0.5) * Rnd()
 
-        ElseIf countf = 1 Then
-            Dim iA() = sortAscending({f(auxCC_sort(0)), f(auxCC_sort(1))})
+        ElseIf nInfeasible = 1 Then
+            Dim iA() = sortAscending({f(feasible(0)), f(feasible(1))})
             ReDim RI(2)
-            RI(0) = auxCC_sort(iA(0))
-            RI(1) = auxCC_sort(iA(1))
-            RI(2) = auxCC(0)
+            RI(0) = feasible(iA(0))
+            RI(1) = feasible(iA(1))
+            RI(2) = infeasible(0)
 
             Sc(0) = 1
             Sc(1) = 0.75 + 0.25 * Rnd()
             Sc(2) = 0.5 + (Sc(1) - 0.5) * Rnd()
-        ElseIf countf = 0 Then
-            Dim iA() = sortAscending(f)
-            RI = iA
+        ElseIf nInfeasible = 0 Then
+            RI = sortAscending(f)
             Sc(0) = 1
             Sc(1) = 0.75 + 0.25 * Rnd()
             Sc(2) = 0.5 + (Sc(1) - 0.5) * Rnd()
@@ -144,64 +137,64 @@ Public Class Metaheuristic
         'cv(), objective/fitness function
         'Auto-select the interior/exterior global best according to their
         'Feasibility
-        Dim countf As Long = 0
+        Dim nInfeasible As Long = 0
         Dim i As Long
-        Dim countInf As Long = 0
-        Dim InitBest As Long
-        Dim auxCC() As Long, auxCC2() As Long, auxF2() As Double
+        Dim nFeasible As Long = 0
+        Dim best As Long
+        Dim infeasible() As Long, feasible() As Long, feasibleFit() As Double
         For i = LBound(cv) To UBound(cv)
             If cv(i) > 0 Then
-                ReDim Preserve auxCC(countf)
-                auxCC(countf) = i
-                countf = countf + 1
+                ReDim Preserve infeasible(nInfeasible)
+                infeasible(nInfeasible) = i
+                nInfeasible = nInfeasible + 1
             End If
 
             If cv(i) = 0 Then
-                ReDim Preserve auxCC2(countInf)
-                auxCC2(countInf) = i
-                ReDim Preserve auxF2(countInf)
-                auxF2(countInf) = Fit(i)
-                countInf = countInf + 1
+                ReDim Preserve feasible(nFeasible)
+                feasible(nFeasible) = i
+                ReDim Preserve feasibleFit(nFeasible)
+                feasibleFit(nFeasible) = Fit(i)
+                nFeasible = nFeasible + 1
             End If
         Next
-        If auxCC Is Nothing Then
-            countf = 0
+        If infeasible Is Nothing Then
+            nInfeasible = 0
         Else
-            countf = auxCC.Length
+            nInfeasible = infeasible.Length
         End If
 
         ' If every member is infeasible, the smallest error is chosen. If none is, the smallest
         ' fitness is chosen. Otherwise the smallest fitness among members with cv exactly 0 is
         ' chosen. Ties go to the first index.
-        If countf = Fit.Length Then
+        If nInfeasible = Fit.Length Then
             ' Minimum relative constraint error selection
-            InitBest = Array.IndexOf(cv, cv.Min)
-        ElseIf countf = 0 Then
+            best = Array.IndexOf(cv, cv.Min)
+        ElseIf nInfeasible = 0 Then
             ' Best fitness selection
-            InitBest = Array.IndexOf(Fit, Fit.Min)
+            best = Array.IndexOf(Fit, Fit.Min)
         Else
             ' Best fitness among the members without constraint error
-            Dim Maxf As Long = Array.IndexOf(auxF2, auxF2.Min)
-            InitBest = auxCC2(Maxf)
+            Dim bestFeasible As Long = Array.IndexOf(feasibleFit, feasibleFit.Min)
+            best = feasible(bestFeasible)
         End If
-        Return InitBest
+        Return best
     End Function
 
     Public Shared Function ConstraintHandling(c() As Object, Optional tol As Double = 0) As Double()
         Dim i, j As Long
         Dim aux As Object()
-        Dim tahx(), cv() As Double
+        Dim colMax(), cv() As Double
 
         ' Determine maximum value for constraints in all chromosomes of the population.
-        ReDim aux(UBound(c)), tahx(0 To UBound(c(1))), cv(UBound(c))
+        ReDim aux(UBound(c)), colMax(0 To UBound(c(1))), cv(UBound(c))
         For i = 0 To UBound(c)
             ReDim aux(i)(UBound(c(i)))
             ' Work on a copy so the caller's constraint values stay unchanged.
             Array.Copy(c(i), aux(i), aux(i).Length)
             For j = 0 To UBound(aux(i))
                 If aux(i)(j) < tol Then aux(i)(j) = 0
-                If aux(i)(j) > tahx(j) Then
-                    tahx(j) = aux(i)(j)
+                If aux(i)(j) > colMax(j) Then
+                    colMax(j) = aux(i)(j)
                 End If
             Next
         Next
@@ -210,8 +203,8 @@ Public Class Metaheuristic
         For i = 0 To UBound(aux)
             For j = 0 To UBound(aux(i))
                 ' A column whose maximum is 0 is left undivided, which avoids dividing by zero.
-                If Not tahx(j) = 0 Then
-                    aux(i)(j) /= tahx(j)
+                If Not colMax(j) = 0 Then
+                    aux(i)(j) /= colMax(j)
                 End If
                 ' cv(i) is the mean of normalized errors. With maxima 4 and 2, errors 2 and 0 give
                 ' 0.25.

@@ -80,10 +80,10 @@ Public Class RuleTests
     End Sub
 
     <Fact>
-    Public Sub CrossoverRateAdaptationSplitsTheBestTenPercentTheMiddleAndTheWorst()
+    Public Sub SplitPopulationGivesTheBestTenPercentTheMiddleAndTheWorst()
         Dim fit = Enumerable.Range(0, 25).Select(Function(k) CDbl(k * 7 Mod 25)).ToArray()
         Dim best(-1), worst(-1), middle(-1) As Integer
-        Metaheuristic.CrossoverRateAdaptation(25, fit, best, worst, middle)
+        Metaheuristic.SplitPopulation(25, fit, best, worst, middle)
         Assert.Equal({0.0, 1.0, 2.0}, best.Select(Function(k) fit(k)))
         Assert.Equal(Enumerable.Range(3, 19).Select(Function(v) CDbl(v)), middle.Select(Function(k) fit(k)))
         Assert.Equal({22.0, 23.0, 24.0}, worst.Select(Function(k) fit(k)))
