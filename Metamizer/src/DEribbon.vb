@@ -9,7 +9,6 @@ Public Class DEribbon
     Public pause As Boolean = False
     Public conv As Boolean = False
     Public Xo As Boolean = False
-    Dim MyUserControl As New UserControl1()
     Private Sub Ribbon1_Load(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonUIEventArgs) Handles MyBase.Load
 
     End Sub
@@ -67,25 +66,25 @@ Public Class DEribbon
     End Sub
 
     Private Sub EditBox1_TextChanged(sender As Object, e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles EditBox1.TextChanged
-        Dim nome = Globals.ThisAddIn.Application.ActiveWorkbook.Names
+        Dim names = Globals.ThisAddIn.Application.ActiveWorkbook.Names
         ' Adding a name that already exists replaces its definition, so each edit overwrites the
         ' hidden setting in the active workbook.
-        nome.Add(Name:="AIOS_DE_nIter", RefersTo:="=" & EditBox1.Text, Visible:=False)
+        names.Add(Name:="AIOS_DE_nIter", RefersTo:="=" & EditBox1.Text, Visible:=False)
         ' Mid from position 2 drops the leading "=" of RefersTo, so typing 100 stores "=100" and
         ' the box shows "100" again.
-        EditBox1.Text = Mid(nome.Item("AIOS_DE_nIter").RefersTo, 2)
+        EditBox1.Text = Mid(names.Item("AIOS_DE_nIter").RefersTo, 2)
     End Sub
 
     Private Sub EditBox2_TextChanged(sender As Object, e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles EditBox2.TextChanged
-        Dim nome = Globals.ThisAddIn.Application.ActiveWorkbook.Names
-        nome.Add(Name:="AIOS_DE_Tmax", RefersTo:="=" & EditBox2.Text, Visible:=False)
-        EditBox2.Text = Mid(nome.Item("AIOS_DE_Tmax").RefersTo, 2)
+        Dim names = Globals.ThisAddIn.Application.ActiveWorkbook.Names
+        names.Add(Name:="AIOS_DE_Tmax", RefersTo:="=" & EditBox2.Text, Visible:=False)
+        EditBox2.Text = Mid(names.Item("AIOS_DE_Tmax").RefersTo, 2)
     End Sub
 
     Private Sub EditBox3_TextChanged(sender As Object, e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles EditBox3.TextChanged
-        Dim nome = Globals.ThisAddIn.Application.ActiveWorkbook.Names
-        nome.Add(Name:="AIOS_DE_nPop", RefersTo:="=" & EditBox3.Text, Visible:=False)
-        EditBox3.Text = Mid(nome.Item("AIOS_DE_nPop").RefersTo, 2)
+        Dim names = Globals.ThisAddIn.Application.ActiveWorkbook.Names
+        names.Add(Name:="AIOS_DE_nPop", RefersTo:="=" & EditBox3.Text, Visible:=False)
+        EditBox3.Text = Mid(names.Item("AIOS_DE_nPop").RefersTo, 2)
     End Sub
 
 
@@ -110,16 +109,16 @@ Public Class DEribbon
     End Sub
 
     Private Sub CheckBox1_Click(sender As Object, e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles CheckBox1.Click
-        Dim nome = Globals.ThisAddIn.Application.ActiveWorkbook.Names
+        Dim names = Globals.ThisAddIn.Application.ActiveWorkbook.Names
         ' Checked joins as True or False, so the name holds =True or =False, and Xo keeps the same
         ' value in memory.
-        nome.Add(Name:="AIOS_DE_X0", RefersTo:="=" & CheckBox1.Checked, Visible:=False)
+        names.Add(Name:="AIOS_DE_X0", RefersTo:="=" & CheckBox1.Checked, Visible:=False)
         Xo = CheckBox1.Checked
     End Sub
 
     Private Sub CheckBox2_Click(sender As Object, e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles CheckBox2.Click
-        Dim nome = Globals.ThisAddIn.Application.ActiveWorkbook.Names
-        nome.Add(Name:="AIOS_DE_conv", RefersTo:="=" & CheckBox2.Checked, Visible:=False)
+        Dim names = Globals.ThisAddIn.Application.ActiveWorkbook.Names
+        names.Add(Name:="AIOS_DE_conv", RefersTo:="=" & CheckBox2.Checked, Visible:=False)
         conv = CheckBox2.Checked
     End Sub
 

@@ -22,16 +22,16 @@ Public Class Form2
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
 
         If ListView1.SelectedItems.Count = 0 Then Exit Sub
-        Dim f4 As New Form3
+        Dim f3 As New Form3
         Visible = False
-        f4.Owner = Me
-        f4.TextBox1.Text = ListView1.SelectedItems(0).SubItems(0).Text
-        f4.ComboBox1.Text = ListView1.SelectedItems(0).SubItems(1).Text
-        f4.TextBox2.Text = ListView1.SelectedItems(0).SubItems(2).Text
-        f4.TextBox3.Text = ListView1.SelectedItems(0).SubItems(3).Text
+        f3.Owner = Me
+        f3.TextBox1.Text = ListView1.SelectedItems(0).SubItems(0).Text
+        f3.ComboBox1.Text = ListView1.SelectedItems(0).SubItems(1).Text
+        f3.TextBox2.Text = ListView1.SelectedItems(0).SubItems(2).Text
+        f3.TextBox3.Text = ListView1.SelectedItems(0).SubItems(3).Text
         ' The selected row index travels in the window caption.
-        f4.Text = ListView1.SelectedIndices(0)
-        f4.Show()
+        f3.Text = ListView1.SelectedIndices(0)
+        f3.Show()
     End Sub
 
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
@@ -43,14 +43,14 @@ Public Class Form2
 
     Private Sub ListView1_MouseDoubleClick(sender As Object, e As MouseEventArgs) Handles ListView1.MouseDoubleClick
 
-        Dim f5 As New Form3
-        f5.Owner = Me
-        f5.TextBox1.Text = ListView1.SelectedItems(0).SubItems(0).Text
-        f5.ComboBox1.Text = ListView1.SelectedItems(0).SubItems(1).Text
-        f5.TextBox2.Text = ListView1.SelectedItems(0).SubItems(2).Text
-        f5.TextBox3.Text = ListView1.SelectedItems(0).SubItems(3).Text
-        f5.Text = ListView1.SelectedIndices(0)
-        f5.Show()
+        Dim f3 As New Form3
+        f3.Owner = Me
+        f3.TextBox1.Text = ListView1.SelectedItems(0).SubItems(0).Text
+        f3.ComboBox1.Text = ListView1.SelectedItems(0).SubItems(1).Text
+        f3.TextBox2.Text = ListView1.SelectedItems(0).SubItems(2).Text
+        f3.TextBox3.Text = ListView1.SelectedItems(0).SubItems(3).Text
+        f3.Text = ListView1.SelectedIndices(0)
+        f3.Show()
         Hide()
     End Sub
 

@@ -55,7 +55,7 @@ Public Class Form4
     Private Sub Form4_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         Dim nCons As Integer
-        Dim [ctype] As Integer
+        Dim consType As Integer
         Dim info(2) As String
         Dim lvi As ListViewItem
         Dim width As Double
@@ -70,10 +70,10 @@ Public Class Form4
 
             For i = 0 To nCons - 1
                 info(0) = Mid(names.Item("AIOS_DE_cCell_" & i).RefersTo, 2)
-                [ctype] = Mid(names.Item("AIOS_DE_ctype_" & i).RefersTo, 2)
+                consType = Mid(names.Item("AIOS_DE_ctype_" & i).RefersTo, 2)
                 ' Choose is 1-based: type 1 shows "==" and type 2 shows "<=". The closing handler
                 ' writes the same codes.
-                info(1) = Choose([ctype], "==", "<=")
+                info(1) = Choose(consType, "==", "<=")
                 info(2) = Mid(names.Item("AIOS_DE_cval_" & i).RefersTo, 2)
                 lvi = New ListViewItem(info)
                 ListView1.Items.Add(lvi)
