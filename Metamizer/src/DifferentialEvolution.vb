@@ -61,20 +61,20 @@ Public Class DifferentialEvolution
         '23. 	Fin_Donde
         '*****************************************************************************************
 
-        Dim a, i, j, T, gen, randNum, randNumQuant, randNum2, indQuantBest, Ld As Integer
+        Dim a, i, j, T, gen, randNum, randNumQuant, randNum2, iBest, rateIndex As Integer
         Dim c1, c2, randIndex, Srate As Double
         Dim sln As solution
-        Dim param1, param2, vars(probl.nvar - 1), vc(probl.nvar - 1) As Double
+        Dim trialFit, ratio, vars(probl.nvar - 1), vc(probl.nvar - 1) As Double
         Dim pop(iter.nPop - 1)() As Double
-        Dim quantCand(iter.nPop - 1), quant(iter.nPop - 1) As Double
-        Dim perc(iter.nPop - 1) As Integer, improve(iter.nPop - 1) As Boolean
+        Dim pfitCopy(iter.nPop - 1), pfit(iter.nPop - 1) As Double
+        Dim stall(iter.nPop - 1) As Integer, improve(iter.nPop - 1) As Boolean
         Dim rateCand(iter.nPop - 1) As Double, sucessRate(10) As Double
-        Dim sucessInd(2) As Integer ''Sucess
-        Dim porcQuant() As Double = {0.05, 0.1}
+        Dim donors(2) As Integer
+        Dim rates() As Double = {0.05, 0.1}
         ' With Gen under 10 no generation falls in the first 10%, where rates are drawn, so a
         ' rate must be set before the first trial.
-        Srate = porcQuant(0)
-        Dim listI(-1), listJ(-1), listK(-1) As Integer
+        Srate = rates(0)
+        Dim best(-1), worst(-1), middle(-1) As Integer
         ReDim sln.x(probl.nvar - 1)
         Array.Copy(probl.xo, vars, vars.Length)
         For i = 0 To probl.nvar - 1
@@ -121,11 +121,11 @@ Public Class DifferentialEvolution
                     End If
                 Next j
                 arrToRange(vars, probl.variables)
-                quant(i) = If(Not probl.minimization, -probl.fitness.Value, probl.fitness.Value)
+                pfit(i) = If(Not probl.minimization, -probl.fitness.Value, probl.fitness.Value)
             Next i
-            ' indQuantBest tracks the index of the lowest quant and is updated only on accepted
+            ' iBest tracks the index of the lowest pfit and is updated only on accepted
             ' trials.
-            indQuantBest = Array.IndexOf(quant, quant.Min)
+            iBest = Array.IndexOf(pfit, pfit.Min)
             gen = 1
             Do While gen <= iter.Tmax Or Globals.Ribbons.Ribbon1.conv
                 For i = 0 To iter.nPop - 1
@@ -134,51 +134,51 @@ Public Class DifferentialEvolution
                     ' 10, then 4 up to 15, 6 up to 20, 8 up to 25, 10 up to 30 and 11 up to 60.
                     If Not improve(i) And gen <= 0.1 * iter.Tmax Then
                         If gen <= iter.Tmax / 60 Then
-                            porcQuant = {0.05, 0.1}
+                            rates = {0.05, 0.1}
                         ElseIf gen <= 0.025 * iter.Tmax And gen > iter.Tmax / 60 Then
-                            porcQuant = {0.05, 0.1, 0.2, 0.3}
+                            rates = {0.05, 0.1, 0.2, 0.3}
                         ElseIf gen <= iter.Tmax / 30 And gen > 0.025 * iter.Tmax Then
-                            porcQuant = {0.05, 0.1, 0.2, 0.3, 0.4, 0.5}
+                            rates = {0.05, 0.1, 0.2, 0.3, 0.4, 0.5}
                         ElseIf gen <= iter.Tmax / 24 And gen > iter.Tmax / 30 Then
-                            porcQuant = {0.05, 0.1, 0.2, 0.3, 0.4, 0.5, 0.6, 0.7}
+                            rates = {0.05, 0.1, 0.2, 0.3, 0.4, 0.5, 0.6, 0.7}
                         ElseIf gen <= 0.05 * iter.Tmax And gen > iter.Tmax / 24 Then
-                            porcQuant = {0.05, 0.1, 0.2, 0.3, 0.4, 0.5, 0.6, 0.7, 0.8, 0.9}
+                            rates = {0.05, 0.1, 0.2, 0.3, 0.4, 0.5, 0.6, 0.7, 0.8, 0.9}
                         ElseIf gen <= 0.1 * iter.Tmax And gen > 0.05 * iter.Tmax Then
-                            porcQuant = {0.05, 0.1, 0.2, 0.3, 0.4, 0.5, 0.6, 0.7, 0.8, 0.9, 0.95}
+                            rates = {0.05, 0.1, 0.2, 0.3, 0.4, 0.5, 0.6, 0.7, 0.8, 0.9, 0.95}
                         End If
                         ' Rnd() is below 1, so this gives an index from 0 to Length - 1.
-                        randNumQuant = CInt(Math.Floor(Rnd() * porcQuant.Length))
-                        Srate = porcQuant(randNumQuant)
+                        randNumQuant = CInt(Math.Floor(Rnd() * rates.Length))
+                        Srate = rates(randNumQuant)
                     ElseIf Not improve(i) And gen > 0.1 * iter.Tmax Then
-                        perc(i) = perc(i) + 1
-                        If perc(i) = 21 Then
-                            perc(i) = 0
-                            porcQuant = {0.05, 0.1, 0.2, 0.3, 0.4, 0.5, 0.6, 0.7, 0.8, 0.9, 0.95}
-                            randNumQuant = CInt(Math.Floor(Rnd() * porcQuant.Length))
-                            Srate = porcQuant(randNumQuant)
+                        stall(i) = stall(i) + 1
+                        If stall(i) = 21 Then
+                            stall(i) = 0
+                            rates = {0.05, 0.1, 0.2, 0.3, 0.4, 0.5, 0.6, 0.7, 0.8, 0.9, 0.95}
+                            randNumQuant = CInt(Math.Floor(Rnd() * rates.Length))
+                            Srate = rates(randNumQuant)
                         End If
                     Else
                         ' An individual that improved uses the rate with the most accumulated
                         ' credit. IndexOf returns the first maximum, so ties, including the
                         ' all-zero start, go to the lowest rate, 0.05.
-                        Ld = Array.IndexOf(sucessRate, sucessRate.Max)
-                        Srate = porcQuant(Ld)
+                        rateIndex = Array.IndexOf(sucessRate, sucessRate.Max)
+                        Srate = rates(rateIndex)
                     End If
                     rateCand(i) = Srate
-                    ' The routine gets a copy, so quant keeps its order by individual whatever is
+                    ' The routine gets a copy, so pfit keeps its order by individual whatever is
                     ' done to the argument.
-                    Array.Copy(quant, quantCand, quantCand.Length)
+                    Array.Copy(pfit, pfitCopy, pfitCopy.Length)
 
-                    SplitPopulation(iter.nPop, quantCand, listI, listJ, listK)
+                    SplitPopulation(iter.nPop, pfitCopy, best, worst, middle)
                     ' Either scheme is chosen with equal chance. This one uses three individuals
                     ' taken from the lists filled above, with two independent weights in [0, 1).
                     If Rnd() <= 0.5 Then
-                        randNumQuant = CInt(Math.Floor(Rnd() * listI.Length))
-                        randNum = CInt(Math.Floor(Rnd() * listJ.Length))
-                        randNum2 = CInt(Math.Floor(Rnd() * listK.Length))
-                        sucessInd(0) = listI(randNumQuant)
-                        sucessInd(1) = listJ(randNum)
-                        sucessInd(2) = listK(randNum2)
+                        randNumQuant = CInt(Math.Floor(Rnd() * best.Length))
+                        randNum = CInt(Math.Floor(Rnd() * worst.Length))
+                        randNum2 = CInt(Math.Floor(Rnd() * middle.Length))
+                        donors(0) = best(randNumQuant)
+                        donors(1) = worst(randNum)
+                        donors(2) = middle(randNum2)
                         c1 = Rnd()
                         c2 = Rnd()
                         ' The coordinate at randIndex always takes the mutant value, so the trial
@@ -186,7 +186,7 @@ Public Class DifferentialEvolution
                         randIndex = Math.Floor(Rnd() * probl.nvar)
                         For j = 0 To probl.nvar - 1
                             If Rnd() < Srate Or randIndex = j Then
-                                vars(j) = pop(sucessInd(2))(j) + c1 * (pop(sucessInd(0))(j) - pop(sucessInd(2))(j)) + c2 * (pop(sucessInd(2))(j) - pop(sucessInd(1))(j))
+                                vars(j) = pop(donors(2))(j) + c1 * (pop(donors(0))(j) - pop(donors(2))(j)) + c2 * (pop(donors(2))(j) - pop(donors(1))(j))
                             Else
                                 vars(j) = pop(i)(j)
                             End If
@@ -208,25 +208,25 @@ Public Class DifferentialEvolution
                             End If
                         Next j
                     Else
-                        ' This is the classic scheme: base sucessInd(2) plus one scaled
+                        ' This is the classic scheme: base donors(2) plus one scaled
                         ' difference, with c1 in (-1, 1) and a random sign.
-                        sucessInd(0) = CInt(Math.Floor(Rnd() * iter.nPop))
-                        Do While sucessInd(0) = i
-                            sucessInd(0) = CInt(Math.Floor(Rnd() * iter.nPop))
+                        donors(0) = CInt(Math.Floor(Rnd() * iter.nPop))
+                        Do While donors(0) = i
+                            donors(0) = CInt(Math.Floor(Rnd() * iter.nPop))
                         Loop
-                        sucessInd(1) = CInt(Math.Floor(Rnd() * iter.nPop))
-                        Do While sucessInd(1) = sucessInd(0) Or sucessInd(1) = i
-                            sucessInd(1) = CInt(Math.Floor(Rnd() * iter.nPop))
+                        donors(1) = CInt(Math.Floor(Rnd() * iter.nPop))
+                        Do While donors(1) = donors(0) Or donors(1) = i
+                            donors(1) = CInt(Math.Floor(Rnd() * iter.nPop))
                         Loop
-                        sucessInd(2) = CInt(Math.Floor(Rnd() * iter.nPop))
-                        Do While sucessInd(2) = sucessInd(1) Or sucessInd(2) = sucessInd(1) Or sucessInd(2) = i
-                            sucessInd(2) = CInt(Math.Floor(Rnd() * iter.nPop))
+                        donors(2) = CInt(Math.Floor(Rnd() * iter.nPop))
+                        Do While donors(2) = donors(1) Or donors(2) = donors(1) Or donors(2) = i
+                            donors(2) = CInt(Math.Floor(Rnd() * iter.nPop))
                         Loop
                         c1 = If(Rnd() <= 0.5, Rnd(), -Rnd())
                         randIndex = Math.Floor(Rnd() * probl.nvar)
                         For j = 0 To probl.nvar - 1
                             If Rnd() < Srate Or randIndex = j Then
-                                vars(j) = pop(sucessInd(2))(j) + c1 * (pop(sucessInd(0))(j) - pop(sucessInd(1))(j))
+                                vars(j) = pop(donors(2))(j) + c1 * (pop(donors(0))(j) - pop(donors(1))(j))
                             Else
                                 vars(j) = pop(i)(j)
                             End If
@@ -247,26 +247,26 @@ Public Class DifferentialEvolution
                         Next j
                     End If
                     arrToRange(vars, probl.variables)
-                    param1 = If(Not probl.minimization, -probl.fitness.Value, probl.fitness.Value)
+                    trialFit = If(Not probl.minimization, -probl.fitness.Value, probl.fitness.Value)
                     ' Ties are accepted, so individuals can drift across flat regions of the
                     ' objective.
-                    If param1 <= quant(i) Then
+                    If trialFit <= pfit(i) Then
                         ' Credit for the crossover rate that produced an accepted trial is 1 minus
                         ' the ratio of the smaller to the larger absolute fitness. For example,
-                        ' old 10 and new 4 give param2 = 0.4 and a credit of 0.6, while an
-                        ' unchanged value earns 0. When the old value is zero, param2 is 0 and the
+                        ' old 10 and new 4 give ratio = 0.4 and a credit of 0.6, while an
+                        ' unchanged value earns 0. When the old value is zero, ratio is 0 and the
                         ' credit is a full 1.
-                        param2 = If(Math.Max(param1, quant(i)) <> 0, Math.Min(Math.Abs(param1), Math.Abs(quant(i))) / Math.Max(Math.Abs(param1), Math.Abs(quant(i))), 0)
-                        ' The rate is credited by its position in porcQuant. Every porcQuant list
-                        ' is a prefix of the 11-entry list, so a given rate sits at the same index
+                        ratio = If(Math.Max(trialFit, pfit(i)) <> 0, Math.Min(Math.Abs(trialFit), Math.Abs(pfit(i))) / Math.Max(Math.Abs(trialFit), Math.Abs(pfit(i))), 0)
+                        ' The rate is credited by its position in rates. Every pool that rates
+                        ' holds is a prefix of the 11-entry list, so a given rate sits at the same index
                         ' in all of them, and sucessRate has one slot per index.
-                        Ld = Array.IndexOf(porcQuant, rateCand(i))
-                        sucessRate(Ld) = sucessRate(Ld) + 1 - param2
+                        rateIndex = Array.IndexOf(rates, rateCand(i))
+                        sucessRate(rateIndex) = sucessRate(rateIndex) + 1 - ratio
 
                         Array.Copy(vc, pop(i), vc.Length)
-                        quant(i) = param1
-                        If param1 <= quant(indQuantBest) Then
-                            indQuantBest = i
+                        pfit(i) = trialFit
+                        If trialFit <= pfit(iBest) Then
+                            iBest = i
                         End If
                         improve(i) = True
                     Else
@@ -276,10 +276,10 @@ Public Class DifferentialEvolution
                 ' The population holds unsnapped values, so the best one is snapped again before
                 ' it becomes the solution. Strict < means the stored solution only changes on a
                 ' real improvement across all tests.
-                If quant(indQuantBest) < sln.f Then
-                    sln.f = quant(indQuantBest)
+                If pfit(iBest) < sln.f Then
+                    sln.f = pfit(iBest)
                     For j = 0 To probl.nvar - 1
-                        vars(j) = pop(indQuantBest)(j)
+                        vars(j) = pop(iBest)(j)
                         a = Array.IndexOf(probl.disVar, j)
                         If a <> -1 Then
                             vars(j) = SetDiscrete(vars(j), probl.disTbl(a))
@@ -357,9 +357,9 @@ Public Class DifferentialEvolution
         '34.    Fin_Donde
         '*****************************************************************************************
 
-        Dim i, j, s, T, gen, rand As Integer
+        Dim i, j, s, T, gen, winner As Integer
         Dim Tx() As Double
-        Dim param1 As Double
+        Dim trialFit As Double
         Dim state As String
         Dim vars(probl.nvar - 1), pval(probl.nvar - 1) As Double
         Dim pfit(iter.nPop - 1) As Double
@@ -436,30 +436,30 @@ Public Class DifferentialEvolution
                         End If
                     Next j
                     arrToRange(vars, probl.variables)
-                    param1 = If(Not probl.minimization, -probl.fitness.Value, probl.fitness.Value)
+                    trialFit = If(Not probl.minimization, -probl.fitness.Value, probl.fitness.Value)
                     '2. Selection
                     preCons = rangeToArr(probl.constraints, probl.consTyp, sett.toleq)
                     r0 = ConstraintHandling({pconstr(s), preCons}, sett.tolin)
-                    rand = SelectBest(r0, {pfit(s), param1})
+                    winner = SelectBest(r0, {pfit(s), trialFit})
                     'The current parent enters the population of the next generation
-                    If rand = 1 Then
+                    If winner = 1 Then
                         ' The arrays are copied element by element, so pop(s) and pconstr(s) do
                         ' not share storage with vars or preCons, which are overwritten on the
                         ' next trial.
                         Array.Copy(vars, pop(s), vars.Length)
-                        pfit(s) = param1
+                        pfit(s) = trialFit
                         Array.Copy(preCons, pconstr(s), preCons.Length)
-                        Tx(s) = r0(rand)
+                        Tx(s) = r0(winner)
                         'Keep current parent as the best individual in the population of the next generation
                         r0 = ConstraintHandling({pconstr(i), preCons}, sett.tolin)
-                        rand = SelectBest(r0, {pfit(i), param1})
-                        If rand = 1 Then i = s
+                        winner = SelectBest(r0, {pfit(i), trialFit})
+                        If winner = 1 Then i = s
                     End If
                 Next s
                 'Keep current parent as the best individual in the population of the next generation
                 r0 = ConstraintHandling({constr, pconstr(i)}, sett.tolin)
-                rand = SelectBest(r0, {sln.f, pfit(i)})
-                If rand = 1 Then
+                winner = SelectBest(r0, {sln.f, pfit(i)})
+                If winner = 1 Then
                     sln.f = pfit(i)
                     Array.Copy(pop(i), sln.x, pop(i).Length)
                     Array.Copy(pconstr(i), constr, constr.Length)
@@ -552,9 +552,9 @@ Public Class DifferentialEvolution
         '55. Fin_Donde
         '*****************************************************************************************
 
-        Dim a, i, j, s, T, gen, rand As Integer
+        Dim a, i, j, s, T, gen, winner As Integer
         Dim Tx(), preCons() As Double
-        Dim param1 As Double
+        Dim trialFit As Double
         Dim state As String
         Dim vars(probl.nvar - 1), pval(probl.nvar - 1) As Double
         Dim pfit(iter.nPop - 1) As Double
@@ -654,28 +654,28 @@ Public Class DifferentialEvolution
                         End If
                     Next j
                     arrToRange(vars, probl.variables)
-                    param1 = If(Not probl.minimization, -probl.fitness.Value, probl.fitness.Value)
+                    trialFit = If(Not probl.minimization, -probl.fitness.Value, probl.fitness.Value)
                     '2. Selection
                     preCons = rangeToArr(probl.constraints, probl.consTyp, sett.toleq)
                     'Infeasible by the equality constraints, the parent enters the population of the next generation
                     r0 = ConstraintHandling({pconstr(s), preCons}, sett.tolin)
-                    rand = SelectBest(r0, {pfit(s), param1})
-                    If rand = 1 Then
+                    winner = SelectBest(r0, {pfit(s), trialFit})
+                    If winner = 1 Then
                         Array.Copy(pval, pop(s), pval.Length)
-                        pfit(s) = param1
+                        pfit(s) = trialFit
                         Array.Copy(preCons, pconstr(s), preCons.Length)
-                        Tx(s) = r0(rand)
+                        Tx(s) = r0(winner)
                         'Take the current best individual of the parents
                         r0 = ConstraintHandling({pconstr(i), preCons}, sett.tolin)
-                        rand = SelectBest(r0, {pfit(i), param1})
-                        If rand = 1 Then i = s
+                        winner = SelectBest(r0, {pfit(i), trialFit})
+                        If winner = 1 Then i = s
                     End If
                 Next s
                 'Take the best individual of the children
                 r0 = ConstraintHandling({constr, pconstr(i)}, sett.tolin)
-                rand = SelectBest(r0, {sln.f, pfit(i)})
+                winner = SelectBest(r0, {sln.f, pfit(i)})
                 'The child is better that parent x(i), so it is then expected as the best solution
-                If rand = 1 Then
+                If winner = 1 Then
                     sln.f = pfit(i)
                     ' The population stores unsnapped values, so discrete inputs are snapped again
                     ' before the solution is stored.
