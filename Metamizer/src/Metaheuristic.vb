@@ -58,25 +58,23 @@ Public Class Metaheuristic
         Dim Tn(2) As Double
         Dim Sc(2) As Double, Sc_sum As Double
         Dim RI() As Integer
-        Dim i, ri2, ri3 As Integer
+        Dim i As Integer
         Dim Rtr(2) As Integer
-        Dim nInfeasible As Integer
+        Dim nInfeasible, nFeasible As Integer
 
         nInfeasible = 0
-        ri2 = 0
-        ri3 = 0
+        nFeasible = 0
         ' Only three candidates are ranked, as Sc, Tn and Rtr have three slots. A cv above zero
         ' counts as infeasible.
         For i = 0 To UBound(cv)
             If cv(i) > 0 Then
-                ReDim Preserve infeasible(ri2)
-                infeasible(ri2) = i
+                ReDim Preserve infeasible(nInfeasible)
+                infeasible(nInfeasible) = i
                 nInfeasible = nInfeasible + 1
-                ri2 = ri2 + 1
             Else
-                ReDim Preserve feasible(ri3)
-                feasible(ri3) = i
-                ri3 = ri3 + 1
+                ReDim Preserve feasible(nFeasible)
+                feasible(nFeasible) = i
+                nFeasible = nFeasible + 1
             End If
         Next
 
@@ -157,11 +155,6 @@ Public Class Metaheuristic
                 nFeasible = nFeasible + 1
             End If
         Next
-        If infeasible Is Nothing Then
-            nInfeasible = 0
-        Else
-            nInfeasible = infeasible.Length
-        End If
 
         ' If every member is infeasible, the smallest error is chosen. If none is, the smallest
         ' fitness is chosen. Otherwise the smallest fitness among members with cv exactly 0 is
